@@ -96,7 +96,7 @@ Public Class ExtendAeroComponent
             If Value = True Then
                 AeroTop = -1
                 AeroLeft = -1
-                AeroBottom = 1
+                AeroBottom = -1
                 AeroRight = -1
             End If
             AF = Value

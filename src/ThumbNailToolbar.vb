@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports System.Drawing
-Imports Microsoft.WindowsAPICodePack
 Imports Microsoft.WindowsAPICodePack.Taskbar
 Imports Microsoft.WindowsAPICodePack.Shell
 

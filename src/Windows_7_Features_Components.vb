@@ -23,10 +23,6 @@ Public Class ExtendAeroComponent
         Public Bottom As Integer
     End Structure
 
-    Public Sub New()
-        MyBase.New
-    End Sub
-
     ' Fields
 
     Dim AT, AL, AB, AR As Integer

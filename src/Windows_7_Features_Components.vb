@@ -168,7 +168,7 @@ Public Class JumplistButtons
                 Dim jumpLink As New JumpListLink(PathList_(B), List_(B))
                 ' Index 0 takes the first icon in the file.
                 jumpLink.IconReference = New IconReference(Images_(B), 0)
-                taskbarList.AddUserTasks(New IJumpListTask() {jumpLink})
+                taskbarList.AddUserTasks(jumpLink)
             Next B
             taskbarList.KnownCategoryToDisplay = CType(3, JumpListKnownCategoryType)
             ' Changes reach the taskbar only when Refresh runs.
@@ -184,7 +184,7 @@ Public Class JumplistButtons
             ' This link is not stored in the arrays that SetJumplist reads.
             Dim jumpLink As New JumpListLink(Path, Title)
             jumpLink.IconReference = New IconReference(IconLocation, 0)
-            taskbarList.AddUserTasks(New IJumpListTask() {jumpLink})
+            taskbarList.AddUserTasks(jumpLink)
             taskbarList.KnownCategoryToDisplay = CType(3, JumpListKnownCategoryType)
             taskbarList.Refresh()
         Catch ex As Exception

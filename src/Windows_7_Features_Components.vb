@@ -162,10 +162,10 @@ Public Class JumplistButtons
             Dim taskbarList As JumpList = JumpList.CreateJumpList
             ' Clearing first means each call replaces the tasks instead of adding to them.
             taskbarList.ClearAllUserTasks()
-            ' The three arrays are matched by index; List_ sets the count, so PathList_ and
+            ' The three arrays are matched by index; JumplistLinks_ sets the count, so PathList_ and
             ' Images_ need at least as many entries.
-            For B As Integer = 0 To List_.Length - 1
-                Dim jumpLink As New JumpListLink(PathList_(B), List_(B))
+            For B As Integer = 0 To JumplistLinks_.Length - 1
+                Dim jumpLink As New JumpListLink(PathList_(B), JumplistLinks_(B))
                 ' Index 0 takes the first icon in the file.
                 jumpLink.IconReference = New IconReference(Images_(B), 0)
                 taskbarList.AddUserTasks(jumpLink)
@@ -200,7 +200,7 @@ Public Class JumplistButtons
         taskbarList.Refresh()
     End Sub
 
-    Dim List_ As String()
+    Dim JumplistLinks_ As String()
     Dim PathList_ As String()
     Dim Images_ As String()
 
@@ -210,10 +210,10 @@ Public Class JumplistButtons
     ''' </summary>
     Public Property JumplistLinks() As String()
         Get
-            Return List_
+            Return JumplistLinks_
         End Get
         Set(ByVal value As String())
-            List_ = value
+            JumplistLinks_ = value
         End Set
     End Property
 
